@@ -101,6 +101,7 @@ Module ModuloCarregarPesquisar
         Else
           idvisitante = 1
         End If
+        reader.Close()
       Catch ex As Exception
         MessageBox.Show("Erro: " & ex.Message, "Mensagem", MessageBoxButtons.OK, MessageBoxIcon.Error)
       End Try

@@ -6,10 +6,6 @@ Partial Class Form1
   Friend WithEvents btnsalvar, btnregistrar As Button
   Friend WithEvents dgvpesquisa, dgvregistros As DataGridView
 
-  Public Sub New()
-    InitializeComponent()
-  End Sub
-
   Private Sub InitializeComponent()
     txtnome = caixa(12, 30)
     txtdocumento = caixa(12, 80)

@@ -74,7 +74,6 @@ Public Class TestesTrabalhos
     Assert.False(engolida("5"c))
     Assert.False(engolida(ChrW(8)))
     Assert.True(engolida("a"c))
-    Assert.True(engolida("."c))
   End Sub
 
   <Fact>

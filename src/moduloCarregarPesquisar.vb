@@ -32,6 +32,7 @@ Module ModuloCarregarPesquisar
         While reader.Read()
           Form1.txtcsala.Text = reader.Item("sala")
         End While
+        reader.Close()
       End Using
     Catch ex As Exception
       MessageBox.Show("Erro: " & ex.Message, "Mensagem", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -63,6 +64,7 @@ Module ModuloCarregarPesquisar
         While reader.Read
           Form1.txtcsala.Text = reader.Item("sala")
         End While
+        reader.Close()
       End Using
     Catch ex As Exception
       MessageBox.Show("Erro: " & ex.Message, "Mensagem", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -73,12 +75,14 @@ Module ModuloCarregarPesquisar
   Function carregar(dgv As DataGridView) As DataTable
     Dim tabela As New DataTable
     Try
-      Conexao.Open()
-      Dim cmd As New SQLiteCommand(Moduloquery.selects, Conexao())
-      ' Each Conexao() call is a separate connection, and Fill opens and closes this one itself.
-      Dim dataSet As New SQLiteDataAdapter(Moduloquery.selects, Conexao())
-      dataSet.Fill(tabela)
-      dgv.DataSource = tabela
+      Using con = Conexao()
+        con.Open()
+        Dim cmd As New SQLiteCommand(Moduloquery.selects, con)
+        ' Each Conexao() call is a separate connection, and Fill opens and closes this one itself.
+        Dim dataSet As New SQLiteDataAdapter(Moduloquery.selects, Conexao())
+        dataSet.Fill(tabela)
+        dgv.DataSource = tabela
+      End Using
     Catch ex As Exception
       MessageBox.Show("Erro" & ex.Message)
     End Try

@@ -18,8 +18,8 @@ Module ModuloCarregarPesquisar
         Dim selects = "select idVisitante,nome,documento,sala from visitante  where documento like @p"
         Dim cmd As New SQLiteCommand(selects, con)
         cmd.Parameters.AddWithValue("@p", "%" & p & "%")
-        Dim dataSet As New SQLiteDataAdapter(cmd)
-        dataSet.Fill(tabela)
+        Dim adaptador As New SQLiteDataAdapter(cmd)
+        adaptador.Fill(tabela)
         reader = cmd.ExecuteReader()
         dgv.DataSource = tabela
         With dgv
@@ -54,8 +54,8 @@ Module ModuloCarregarPesquisar
         Dim selects = "select idVisitante,nome,documento,sala from visitante where nome like @p"
         Dim cmd As New SQLiteCommand(selects, con)
         cmd.Parameters.AddWithValue("@p", "%" & p & "%")
-        Dim dataSet As New SQLiteDataAdapter(cmd)
-        dataSet.Fill(tabela)
+        Dim adaptador As New SQLiteDataAdapter(cmd)
+        adaptador.Fill(tabela)
         reader = cmd.ExecuteReader
         dgv.DataSource = tabela
         With dgv
@@ -79,8 +79,8 @@ Module ModuloCarregarPesquisar
         con.Open()
         Dim cmd As New SQLiteCommand(Moduloquery.selects, con)
         ' Each Conexao() call is a separate connection, and Fill opens and closes this one itself.
-        Dim dataSet As New SQLiteDataAdapter(Moduloquery.selects, Conexao())
-        dataSet.Fill(tabela)
+        Dim adaptador As New SQLiteDataAdapter(Moduloquery.selects, Conexao())
+        adaptador.Fill(tabela)
         dgv.DataSource = tabela
       End Using
     Catch ex As Exception

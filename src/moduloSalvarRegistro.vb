@@ -22,7 +22,7 @@ Module ModuloSalvarRegistro
 
       cmd = New SQLiteCommand(insertRegistro, con)
       ' Uses the module-level idvisitante as last set by geraRegistro.
-      cmd.Parameters.AddWithValue("@idregistro", idvisitante)
+      cmd.Parameters.AddWithValue("@idvisitante", idvisitante)
       cmd.Parameters.AddWithValue("@sala", sala)
       cmd.Parameters.AddWithValue("@datareg", Convert.ToDateTime(data).ToString("yyyy/MM/dd"))
       cmd.Parameters.AddWithValue("@horaregistro", Convert.ToDateTime(hora).ToString("HH:mm:ss"))
@@ -41,7 +41,7 @@ Module ModuloSalvarRegistro
       Try
         con.Open()
         cmd = New SQLiteCommand(insertRegistro, con)
-        cmd.Parameters.AddWithValue("@idregistro", idcvisitante)
+        cmd.Parameters.AddWithValue("@idvisitante", idcvisitante)
         cmd.Parameters.AddWithValue("@sala", sala)
         cmd.Parameters.AddWithValue("@datareg", Convert.ToDateTime(data).ToString("yyyy/MM/dd"))
         cmd.Parameters.AddWithValue("@horaregistro", Convert.ToDateTime(hora).ToString("HH:mm:ss"))

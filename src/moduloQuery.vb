@@ -7,7 +7,7 @@ Module Moduloquery
   ''' </summary>
   Public ReadOnly Property selects As String
     Get
-      Return "select visitante.Nome,registro.Sala,registro.Data,registro.Hora from visitante  inner join Registro on visitante.idvisitante = Registro.idVisitante where registro.data like '%" & Convert.ToDateTime(Date.Now.ToShortDateString()).ToString("yyyy/MM/dd") & "%'"
+      Return "select visitante.Nome,registro.Sala,registro.Data,registro.Hora from visitante  inner join Registro on visitante.idvisitante = Registro.idVisitante where registro.data like '%" & Date.Today.ToString("yyyy/MM/dd") & "%'"
     End Get
   End Property
   Public novoRegistro As String = "select idvisitante from visitante order by idvisitante desc"

@@ -16,16 +16,16 @@ Module ModuloSalvarRegistro
       cmd.Parameters.AddWithValue("@sala", sala)
       ' "/" in this format is the culture's date separator. selects builds its filter the same
       ' way.
-      cmd.Parameters.AddWithValue("@data", Convert.ToDateTime(data).ToString("yyyy/MM/dd"))
-      cmd.Parameters.AddWithValue("@hora", Convert.ToDateTime(hora).ToString("HH:mm:ss"))
+      cmd.Parameters.AddWithValue("@data", data.ToString("yyyy/MM/dd"))
+      cmd.Parameters.AddWithValue("@hora", hora.ToString("HH:mm:ss"))
       cmd.ExecuteNonQuery()
 
       cmd = New SQLiteCommand(insertRegistro, con)
       ' Uses the module-level idvisitante as last set by geraRegistro.
       cmd.Parameters.AddWithValue("@idvisitante", idvisitante)
       cmd.Parameters.AddWithValue("@sala", sala)
-      cmd.Parameters.AddWithValue("@datareg", Convert.ToDateTime(data).ToString("yyyy/MM/dd"))
-      cmd.Parameters.AddWithValue("@horaregistro", Convert.ToDateTime(hora).ToString("HH:mm:ss"))
+      cmd.Parameters.AddWithValue("@datareg", data.ToString("yyyy/MM/dd"))
+      cmd.Parameters.AddWithValue("@horaregistro", hora.ToString("HH:mm:ss"))
       cmd.ExecuteNonQuery()
       notiicon.Icon = My.Resources.system_software_installer_arrow_down_22486
       notiicon.Visible = True
@@ -43,8 +43,8 @@ Module ModuloSalvarRegistro
         cmd = New SQLiteCommand(insertRegistro, con)
         cmd.Parameters.AddWithValue("@idvisitante", idcvisitante)
         cmd.Parameters.AddWithValue("@sala", sala)
-        cmd.Parameters.AddWithValue("@datareg", Convert.ToDateTime(data).ToString("yyyy/MM/dd"))
-        cmd.Parameters.AddWithValue("@horaregistro", Convert.ToDateTime(hora).ToString("HH:mm:ss"))
+        cmd.Parameters.AddWithValue("@datareg", data.ToString("yyyy/MM/dd"))
+        cmd.Parameters.AddWithValue("@horaregistro", hora.ToString("HH:mm:ss"))
         cmd.ExecuteNonQuery()
         notiicon.Icon = My.Resources.system_software_installer_arrow_down_22486
         notiicon.Visible = True
